@@ -1,0 +1,600 @@
+using System.Data;
+using System;
+using System.Data.SqlClient;
+using System.Windows.Forms;
+using System.Runtime.CompilerServices;
+using System.Data.Odbc;
+using EDKB08_Single.edokadb;
+
+namespace EDKB08_Single
+    {
+    public partial class clsCheckandImport
+        {
+        //**********************************************************************************************************
+        //===> Properties
+        //**********************************************************************************************************
+        private DataTable m_indexdata;
+        private DataTable TmpTable;
+        string Fnkt;
+        bool BarcodeImport;
+        bool Status_Bereit_Zur_Eingangsarchivierung;
+        bool bckstatussequenz;
+        string Dokumentid;
+        int dokumenttypnr;
+
+        DataSet general_ds;
+        private bool DokumentArchiviert;
+        public DataTable IndexData
+            {
+            get
+                {
+                return m_indexdata;
+                }
+            set
+                {
+                m_indexdata = value;
+                }
+            }
+
+        public clsCheckandImport()
+            {
+            Fnkt = "";
+            BarcodeImport = false;
+            Status_Bereit_Zur_Eingangsarchivierung = false;
+            bckstatussequenz = false;
+
+            general_ds = new DataSet();
+            }
+
+        public bool CheckandImport()
+            {
+            Globals.Fehler = 0;
+            string sSerienbriefNr = "";
+
+            // Column 12 of the source application row selects the mode. With "1", every row is
+            // validated first and nothing is imported unless all rows pass. Otherwise each row is
+            // validated and imported in the same pass, so rows before a failing one are already
+            // imported.
+            if (Convert.ToString(Globals.Herkunftsapplikation.Rows[0][12]) == "1")
+                {
+                
+                Globals.temp_indexdaten = IndexData;
+                for (int i = 0; i <= IndexData.Rows.Count - 1; i++)
+                    {
+                    // Import data is saved only in the first pass, so the second, importing pass
+                    // does not save the rows a second time.
+                    Save_ImportDaten(i);
+                    Checkdata(false, i );
+                    }
+                // Fehler is global and any failing row sets it. A non-zero value here aborts the
+                // whole batch before any document is imported.
+                if (Globals.Fehler != 0)
+                    {
+                    Globals.Journal.Insert_Journal("", "", "", "", "", "Verarbeitung feherhaft abgebrochen. Es wurden keine Dokumente importiert.", "", "");
+                    return false;
+                    }
+               
+                // Checkdata runs again with import enabled, so partner and barcode resolution
+                // repeat for every row.
+                for (int i = 0; i <= IndexData.Rows.Count - 1; i++)
+                    {
+                    Checkdata(true, i);
+                    }
+                }
+            else
+                {
+                Globals.temp_indexdaten = IndexData;
+                for (int i = 0; i <= IndexData.Rows.Count - 1; i++)
+                    {
+                    Save_ImportDaten(i);
+                    Checkdata(true, i);
+                    }
+            }
+            try
+            {
+            //*** EDKB09 
+            if (Convert.ToString(Globals.Herkunftsapplikation.Rows[0][1]) == "EDKB09")
+            {
+                clsDokument dokument = new clsDokument();
+                clsEdex_sb_serienbrief serienbrief = new clsEdex_sb_serienbrief();
+
+                int AnzahlAngelegterSeriendokumente;
+                int BereitsImportierteSeriendokumente;
+
+                AnzahlAngelegterSeriendokumente = 0;
+                BereitsImportierteSeriendokumente = 0;
+
+                string[] sourcearray;
+                {
+                    // The series letter number comes only from the first row, from the second ';'
+                    // field of Dokumentwert2. For example, "X;123" gives 123.
+                    String s = IndexData.Rows[0]["Dokumentwert2"].ToString();
+
+                    sSerienbriefNr = Convert.ToString(0);
+
+                    // IndexOf > 1 needs the semicolon at position 2 or later. A semicolon at
+                    // position 0 or 1, or none at all, leaves the number at 0.
+                    if (s.IndexOf(";") > 1)
+                    {
+                        sourcearray = s.Split(new char[] { ';' });
+                        sSerienbriefNr = sourcearray[1].ToString();
+
+                    }
+
+                    // A non-numeric number throws here, as does a missing iBestaetigt on line 117.
+                    // Both are handled by the catch below, which only journals that the check
+                    // could not be done.
+                    serienbrief.iSerienbriefnr = Convert.ToInt32(sSerienbriefNr);
+                    serienbrief.SelectOne();
+
+                    AnzahlAngelegterSeriendokumente = serienbrief.iBestaetigt.Value;
+
+
+                    //*** jetzt alle Dokumente checken ob in EDOKA importiert.
+                    for (int i = 0; i <= IndexData.Rows.Count - 1; i++)
+                    {
+
+                        // The same dokument object is reused for every row and refilled by
+                        // SelectOne.
+                        dokument.sDokumentid = Convert.ToString(IndexData.Rows[i]["dokumentid"]);
+                        dokument.SelectOne();
+
+                        // A row whose partner number renders as "Null" counts as not yet in the
+                        // archive. Every other row counts as imported.
+                        if (dokument.iNrpar00.ToString() == "Null")
+                        {
+                            //*** Dokument nicht in EDOKA
+
+                        }
+                        else
+                        {
+                            //*** Dokument in EDOKA
+                            BereitsImportierteSeriendokumente = BereitsImportierteSeriendokumente + 1;
+                        }
+
+                    }
+
+                    // A mismatch between confirmed and imported counts is only journaled. It does
+                    // not change the result of this method.
+                    if (AnzahlAngelegterSeriendokumente != BereitsImportierteSeriendokumente)
+                    {
+                        Globals.Journal.Insert_Journal("", "", "", "", "", "EDKB09: Dok-Import fehlerhaft SBNr " + sSerienbriefNr + " Bestaetigt: " + AnzahlAngelegterSeriendokumente + " Importiert: " + BereitsImportierteSeriendokumente, "", "");
+                    }
+
+                    else
+                    {
+                        Globals.Journal.Insert_Journal("", "", "", "", "", "EDKB09: Dok-Import erfolgreich SBNr " + sSerienbriefNr + " Bestaetigt: " + AnzahlAngelegterSeriendokumente + " Importiert: " + BereitsImportierteSeriendokumente, "", "");
+
+                    }
+
+                    dokument.Dispose();
+                    serienbrief.Dispose();
+                }
+            }
+            }
+            catch (Exception)
+            {
+                Globals.Journal.Insert_Journal("", "", "", "", "", "EDKB09: SBNr " + sSerienbriefNr + " konnte nicht geprüft werden.", "", "");
+            }
+
+            // The result is always false. The outcome is reported through Globals.Fehler and the
+            // journal.
+            return false;
+        }
+       
+        private Boolean Checkdata(Boolean DokImport, int datarow)
+            {
+           
+            string Importstate;
+
+            // The function code is in column 0, upper-cased. Check_Funktion also stores it in
+            // Fnkt, which the checks below test.
+            if ((Check_Funktion(Microsoft.VisualBasic.Strings.UCase(Convert.ToString(IndexData.Rows[datarow][0]))) == false))
+            {
+                Globals.Fehler = 1;
+
+                Globals.Journal.Insert_Journal(Convert.ToString(datarow), "", "", "", Convert.ToString(Globals.Fehler), Convert.ToString("Ungültige Funktion: " + IndexData.Rows[datarow][0]), "", "");
+
+                return false;
+            }
+            // The single & does not short-circuit, so Check_Partnerzuordnung runs for every row,
+            // not only ADD rows. It can set Fehler, write to the journal, rewrite column 1 and set
+            // BarcodeImport for UPD, DEL and REPL rows too.
+            if (Fnkt == "ADD" & Check_Partnerzuordnung(datarow) == false)
+                {
+                // A barcode row whose partner could not be resolved stops here, and no EDOKA
+                // partner is captured for it.
+                if (BarcodeImport)
+                    {
+                    return false;
+                    }
+                if (Check_EDOKA_Partner_Erfassen(datarow) == false)
+                    {
+                    Globals.Fehler = 7;
+
+                    Globals.Journal.Insert_Journal(Convert.ToString(datarow), "", "", "", Convert.ToString(Globals.Fehler), Convert.ToString("Erfassung des EDOKA-Partners ist fehlgeschlagen: " + IndexData.Rows[datarow][5]), "", "");
+
+                    return false;
+                    }
+                }
+            // With the single & operators, Check_Dokumentdaten runs for every row. Its result only
+            // matters for ADD and REPL.
+            if ((Fnkt == "ADD" | Fnkt == "REPL") & Check_Dokumentdaten(datarow) == false)
+                {
+                // For barcode imports, a failed document data check does not stop the row.
+                if (BarcodeImport == false)
+                    {
+                    return false;
+                    }
+                }
+            if ((Fnkt == "UPD" || Fnkt == "DEL" || Fnkt == "REPL"))
+                {
+                // If column 22 is filled, the existing document is found by mode 1 with that
+                // value. Otherwise mode 2 is used with column 12. Only a mode 1 failure is
+                // tolerated for barcode imports.
+                if (Convert.ToString(IndexData.Rows[datarow][22]) != "")
+                    {
+                    if ((get_edoka_dokument(1, Convert.ToString(IndexData.Rows[datarow][22]), datarow) == false) && (BarcodeImport != true))
+                        {
+                        return false;
+                        }
+                    }
+                else
+                    if (get_edoka_dokument(2, Convert.ToString(IndexData.Rows[datarow][12]), datarow) != true)
+                    {
+                    return false;
+                    }
+                }
+            if (DokImport == true)
+                {
+                // The employee number is set globally per row before any import step that may read
+                // it.
+                Globals.Mitarbeiternr = Get_EDOKA_Mitarbeiter(datarow);
+              
+                Importstate = Microsoft.VisualBasic.Strings.UCase(Convert.ToString(IndexData.Rows[datarow][0]));
+                if ((Importstate == "ADD"))
+                    {
+                    try
+                        {
+                        Import_Dokument(datarow);
+                        // This condition is always true, so document values are inserted after
+                        // every successful import.
+                        if (BarcodeImport == false || BarcodeImport == true)
+                            {
+                            Insert_Dokumentwerte(datarow);
+
+                  
+                            Globals.Journal.Insert_Journal(Convert.ToString(datarow), Convert.ToString(IndexData.Rows[datarow][1]), Convert.ToString(IndexData.Rows[datarow][11]), Convert.ToString(IndexData.Rows[datarow][12]), "0", "Dokument erfolgreich importiert", Dokumentid, "");
+
+                            }
+
+                   
+
+                        // The flag is reset so the next row is not treated as a barcode import.
+                        // This happens only when the import succeeds.
+                        BarcodeImport = false;
+                        }
+                    catch (Exception ex)
+                        {
+                        // The exception is caught per row, so the loop continues with the next row
+                        // after journaling -17.
+                        Globals.Fehler = -17;
+                        Globals.Journal.Insert_Journal(Convert.ToString(datarow), Convert.ToString(IndexData.Rows[datarow][1]), Convert.ToString(IndexData.Rows[datarow][11]), Convert.ToString(IndexData.Rows[datarow][12]), Convert.ToString(-17), "Fehler beim Dokumentimport: " + ex.Message, Dokumentid, "");
+                        }
+                    }
+                else
+                    if ((Importstate == "DEL"))
+                    {
+                    Delete_Dokument(datarow);
+                    }
+                    else
+                        if ((Importstate == "UPD"))
+                        {
+                        Update_Dokumentwerte(datarow);
+                        }
+                        else
+                            if ((Importstate == "REPL"))
+                            {
+                            Replace_Dokument(datarow);
+                            }
+                }
+            // The result is always false. Callers rely on Fehler and the journal instead.
+            return false;
+        }
+
+        /// <summary>
+        /// The parameter hides the field, so this.Fnkt is the stored value. The match ignores case,
+        /// and an unknown code clears the stored function.
+        /// </summary>
+        private bool Check_Funktion(string Fnkt)
+        {
+
+            this.Fnkt = "";
+            this.Fnkt = Fnkt;
+            string test;
+            test = Microsoft.VisualBasic.Strings.UCase(Fnkt);
+            if (test == "ADD")
+            {
+
+                return true;
+            }
+            else
+                if (test == "DEL")
+                {
+                return true;
+            }
+                else
+                    if (test == "REPL")
+                    {
+                    return true;
+                }
+                    else
+                        if (test == "UPD")
+                        {
+                        return true;
+                    }
+                        else
+                        {
+                        this.Fnkt = "";
+                        return false;
+                        }
+
+        }
+
+        private bool Check_Partnerzuordnung(int datarow)
+        {
+          
+            int FoundKst = default(int);
+           
+            //**************************************************************************************************
+            try
+            {
+                // An empty partner number, or the value 91001634, skips the direct partner lookup
+                // and falls through to the VV-number path.
+                if ((Convert.ToString(IndexData.Rows[datarow][1]) != "" && Convert.ToString(IndexData.Rows[datarow][1]) != "91001634"))
+                {
+          
+                    clsPartner edk_partner = new clsPartner();
+                    try
+                    {
+                        edk_partner.cpMainConnectionProvider = Globals.conn_edoka;
+                        try
+                        {
+                            // A non-numeric partner number counts as partner not found (error 3).
+                            edk_partner.iNRPAR00 = Convert.ToInt32(IndexData.Rows[datarow][1]);
+                        }
+                        catch (Exception)
+                        {
+                            Globals.Fehler = 3;
+                            Globals.Journal.Insert_Journal(Convert.ToString(datarow), Convert.ToString(IndexData.Rows[datarow][1]), "", "", Convert.ToString(Globals.Fehler), Convert.ToString("Partnerzuordnung Partner: " + IndexData.Rows[datarow][1] + " in EDOKA nicht vorhanden."), "", "");
+                            return false;
+                        }
+                        // TmpTable is a shared field and is overwritten by each lookup.
+                        TmpTable = edk_partner.SelectOne();
+                        if (TmpTable.Rows.Count == 0)
+                        {
+                            Globals.Fehler = 3;
+                            Globals.Journal.Insert_Journal(Convert.ToString(datarow), Convert.ToString(IndexData.Rows[datarow][1]), "", "", Convert.ToString(Globals.Fehler), Convert.ToString("Partnerzuordnung Partner: " + IndexData.Rows[datarow][1] + " in EDOKA nicht vorhanden."), "", "");
+                            return false;
+                        }
+
+                        return true;
+                    }
+                    catch (Exception)
+                    {//nichts machen
+                    }
+                    finally
+                    {
+                        edk_partner.Dispose();
+                    }
+
+                }
+
+            }
+
+            catch (Exception ex1)
+            {
+                //----- Zuordnung könnte " " enthalten.
+
+                if ((Convert.ToString(IndexData.Rows[datarow][1]) != "0"))
+                {
+           
+                    // This retry runs only if the outer block threw, and only when the partner
+                    // number is not "0".
+                    clsPartner edk_partner = new clsPartner();
+                    try
+                    {
+                        edk_partner.cpMainConnectionProvider = Globals.conn_edoka;
+                        edk_partner.iNRPAR00 = Convert.ToInt32(IndexData.Rows[datarow][1]);
+                        TmpTable = edk_partner.SelectOne();
+                        if (TmpTable.Rows.Count == 0)
+                        {
+                            Globals.Fehler = 3;
+                            Globals.Journal.Insert_Journal(Convert.ToString(datarow), Convert.ToString(IndexData.Rows[datarow][1]), "", "", Convert.ToString(Globals.Fehler), Convert.ToString("Partnerzuordnung Partner: " + IndexData.Rows[datarow][1] + " in EDOKA nicht vorhanden."), "", "");
+                            return false;
+                        }
+
+                        return true;
+                    }
+                    catch (Exception e)
+                    {//nichts machen
+                    }
+                    finally
+                    {
+                        edk_partner.Dispose();
+                    }
+
+                }
+            }
+            //**************************************************************************************************
+
+
+            if ((Convert.ToString(IndexData.Rows[datarow][2]) != "" || Convert.ToString(IndexData.Rows[datarow][1]) == "91001634"))
+            {
+
+                // The VV path runs when a VV number is given, or for partner 91001634 even without
+                // one.
+                clsVV edk_VV = new clsVV();
+
+                // ---- VV-Nr bereinigen
+                string var_vv = "";
+
+                // For PMS, the VV number is the second field of column 28 with dots removed, used
+                // only if there are exactly two fields. For example, "A;12.345" gives "12345".
+                if ((Convert.ToString(Globals.Herkunftsapplikation.Rows[0][1]) == "PMS"))
+                {
+                    var_vv = "";
+                    string[] sourcearray;
+                    string strtemp0 = Convert.ToString(IndexData.Rows[datarow][28]);
+                    sourcearray = strtemp0.Split(new char[] { ';' });
+                    if ((sourcearray.Length == 2))
+                    {
+                        var_vv = sourcearray[1];
+                        var_vv = Microsoft.VisualBasic.Strings.Replace(var_vv, ".", "", 1, -1, Microsoft.VisualBasic.CompareMethod.Binary);
+
+                    }
+                }
+                else
+                {
+                    // Other sources keep only the digits of column 2. For example, "12-34 5" gives
+                    // "12345".
+                    for (int i = 1; i <= Microsoft.VisualBasic.Strings.Len(IndexData.Rows[datarow][2]); i++)
+                    {
+                        if ((Microsoft.VisualBasic.Strings.Mid(Convert.ToString(IndexData.Rows[datarow][2]), i, 1) == "0" || Microsoft.VisualBasic.Strings.Mid(Convert.ToString(IndexData.Rows[datarow][2]), i, 1) == "1" || Microsoft.VisualBasic.Strings.Mid(Convert.ToString(IndexData.Rows[datarow][2]), i, 1) == "2" || Microsoft.VisualBasic.Strings.Mid(Convert.ToString(IndexData.Rows[datarow][2]), i, 1) == "3" || Microsoft.VisualBasic.Strings.Mid(Convert.ToString(IndexData.Rows[datarow][2]), i, 1) == "4" || Microsoft.VisualBasic.Strings.Mid(Convert.ToString(IndexData.Rows[datarow][2]), i, 1) == "5" || Microsoft.VisualBasic.Strings.Mid(Convert.ToString(IndexData.Rows[datarow][2]), i, 1) == "6" || Microsoft.VisualBasic.Strings.Mid(Convert.ToString(IndexData.Rows[datarow][2]), i, 1) == "7" || Microsoft.VisualBasic.Strings.Mid(Convert.ToString(IndexData.Rows[datarow][2]), i, 1) == "8" || Microsoft.VisualBasic.Strings.Mid(Convert.ToString(IndexData.Rows[datarow][2]), i, 1) == "9"))
+                        {
+                            var_vv = var_vv + Microsoft.VisualBasic.Strings.Mid(Convert.ToString(IndexData.Rows[datarow][2]), i, 1);
+                        }
+                    }
+                }
+
+                // Left-pad to 12 digits. For example, "12345" becomes "000000012345". Longer
+                // values stay unchanged.
+                while (Microsoft.VisualBasic.Strings.Len(var_vv) < 12)
+                {
+                    var_vv = "0" + var_vv;
+                }
+
+                try
+                {
+                    if (Microsoft.VisualBasic.Information.IsNumeric(var_vv))
+                    {
+                        FoundKst = Get_VVPartner(var_vv);
+                    }
+                    // FoundKst 0 means no VV relation was found. That is an error, except for
+                    // partner 91001634, which is accepted without a partner.
+                    if (FoundKst == 0 && Convert.ToString(IndexData.Rows[datarow][1]) != "91001634")
+                    {
+                        Globals.Fehler = 4;
+                        Globals.Journal.Insert_Journal(Convert.ToString(datarow), "", "", "", Convert.ToString(Globals.Fehler), Convert.ToString("Partnerzuordnung über VV-NR: " + IndexData.Rows[datarow][2] + " Keine VV-Beziehung in EDOKA vorhanden."), "", "");
+                        return false;
+                    }
+                    if (FoundKst == 0 && Convert.ToString(IndexData.Rows[datarow][1]) == "91001634")
+                    {
+                        return true;
+                    }
+                    else
+                    {
+                        // The found partner is written back into column 1 so later steps of this
+                        // row use it.
+                        IndexData.Rows[datarow][1] = FoundKst;
+                        return true;
+                    }
+                }
+                catch (Exception e)
+                {//nichts machen
+                }
+                finally
+                {
+                    edk_VV.Dispose();
+                }
+            }
+            //**************************************************************************************************
+
+            BarcodeImport = false;
+            // A filled barcode in column 3 marks the row as a barcode import even before the
+            // barcode is resolved.
+            if (Convert.ToString(IndexData.Rows[datarow][3]) != "")
+            {
+                BarcodeImport = true;
+            }
+
+            string NewDocumentid = "";
+            if ((Convert.ToString(IndexData.Rows[datarow][3]) != ""))
+
+            {
+
+                // A 16-character barcode is turned into a document id by adding a prefix. Any
+                // other barcode is looked up numerically. A failed lookup is swallowed, and the
+                // document query below then decides.
+                if ((Microsoft.VisualBasic.Strings.Len(IndexData.Rows[datarow][3]) == 16))
+                {
+                    NewDocumentid = "OFFEDK" + Microsoft.VisualBasic.Strings.Trim(Convert.ToString(IndexData.Rows[datarow][3]));
+                }
+                else
+                {
+                    try
+                    {
+                        NewDocumentid = get_bcdokumentid(Convert.ToInt32(IndexData.Rows[datarow][3]));
+                    }
+                    catch (Exception)
+                    {
+                    }
+
+
+                }
+
+                clsDokument edkdokument = new clsDokument();
+                try
+                {
+                    edkdokument.cpMainConnectionProvider = Globals.conn_edoka;
+                    edkdokument.sDokumentid = NewDocumentid;
+                    TmpTable = edkdokument.SelectOne();
+                    if (TmpTable.Rows.Count == 0)
+                        {
+                        Globals.Fehler = 5;
+                        Globals.Journal.Insert_Journal(Convert.ToString(datarow), "", "", "", Convert.ToString(Globals.Fehler), Convert.ToString("Partnerzuordung über BarcodeID: " + IndexData.Rows[datarow][3] + " Dokument in EDOKA nicht vorhanden."), "", "");
+                        return false;
+                        }
+
+
+                    // Check_Dokumentwert must pass before the partner is taken from the document.
+                    if (Check_Dokumentwert(Convert.ToString(IndexData.Rows[datarow][3]), datarow, NewDocumentid) != true)
+                        {
+                        return false;
+                        }
+
+                    // The partner comes from the existing archived document.
+                    IndexData.Rows[datarow][1] = edkdokument.iNrpar00.Value;
+                    //*** Dokumentalisierung durch Terminalarchivierung
+                    BarcodeImport = true;
+
+                    return true;
+                    }
+                catch (Exception ex)
+                    {
+                    // This journals the current Fehler value without setting a new code, and the
+                    // method then continues to the cost-centre check.
+                    Globals.Journal.Insert_Journal(Convert.ToString(datarow), "", "", "", Convert.ToString(Globals.Fehler), Convert.ToString("Partnerzuordung über BarcodeID: " + IndexData.Rows[datarow][3] + " Dokument in EDOKA nicht vorhanden." + ex.Message), "", "");
+                    }
+                finally
+                    {
+                    edkdokument.Dispose();
+                    }
+
+
+
+                }
+
+            // Assignment by cost centre in column 4 always fails with error 6.
+            if (Convert.ToString(IndexData.Rows[datarow][4]) != "")
+            {
+                Globals.Fehler = 6;
+                Globals.Journal.Insert_Journal(Convert.ToString(datarow), "", "", "", Convert.ToString(Globals.Fehler), Convert.ToString("Partnerzuordnung über KST ist noch nicht implementiert."), "", "");
+                return false;
+            }
+
+            // A row with no usable assignment criterion fails without a journal entry.
+            return false;
+        }
+        }
+}
