@@ -596,5 +596,36 @@ namespace EDKB08_Single
             // A row with no usable assignment criterion fails without a journal entry.
             return false;
         }
+
+        /// <summary>
+        /// Speichert die Zeile datarow der Indexdaten, ihre Werte mit "|" verbunden, unter der Jobnummer.
+        /// </summary>
+        private void Save_ImportDaten(int datarow)
+        {
+            Globals.conn_edoka.Execute("INSERT INTO importdaten (import_jobnr, import_eintragnr, indexdaten) VALUES (?, ?, ?)", Globals.Journal.Import_JobNr, datarow, string.Join("|", Globals.temp_indexdaten.Rows[datarow].ItemArray));
+        }
+
+        private bool Check_EDOKA_Partner_Erfassen(int datarow) { throw new NotImplementedException(); }
+        private bool Check_Dokumentdaten(int datarow) { throw new NotImplementedException(); }
+        private int Get_VVPartner(string VVNr) { throw new NotImplementedException(); }
+        private int Get_EDOKA_Mitarbeiter(int datarow) { throw new NotImplementedException(); }
+        private int Get_EDOKA_Dokumenttypnr(int datarow) { throw new NotImplementedException(); }
+        private DataTable Cold_Werte(int Dokumenttypnr) { throw new NotImplementedException(); }
+        private int Dokumentstatus_erstellen_und_Status_Setzen(int datarow, bool Setzen, int BLKunde) { throw new NotImplementedException(); }
+        private bool Dokument_in_DB_Sichern(string Dokumentid, int datarow, bool Eingangsarchivierung = true) { throw new NotImplementedException(); }
+        private void COLD_Index_Sichern(int Indexset, string Dokumentid) { throw new NotImplementedException(); }
+        private void Update_DokumentColdIndexwert(string Dokumentid, int Indexset, int Indexnr, string Indexwert) { throw new NotImplementedException(); }
+        private void Update_FANummer(int datarow) { throw new NotImplementedException(); }
+        private void insert_fa_bcimport(string Dokumentid, int datarow, string Extension) { throw new NotImplementedException(); }
+        private void Insert_Dokumentwerte(int datarow) { throw new NotImplementedException(); }
+        private void Insert_Bedingte_Retournierung(int datarow) { throw new NotImplementedException(); }
+        private string get_bcdokumentid(int Barcode) { throw new NotImplementedException(); }
+        private bool Check_Dokumentwert(string Barcode, int datarow, string Dokumentid) { throw new NotImplementedException(); }
+        private void Update_FANummer_Barcodeimport(int datarow) { throw new NotImplementedException(); }
+        private void send_deleted_mail(string Adresse, string Dokumentid) { throw new NotImplementedException(); }
+        private bool get_edoka_dokument(int Modus, string Wert, int datarow) { throw new NotImplementedException(); }
+        private void Update_Dokumentwerte(int datarow) { throw new NotImplementedException(); }
+        private void Delete_Dokument(int datarow) { throw new NotImplementedException(); }
+        private void Replace_Dokument(int datarow) { throw new NotImplementedException(); }
         }
 }
