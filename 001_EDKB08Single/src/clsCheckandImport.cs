@@ -4,6 +4,7 @@ using System.Data.SqlClient;
 using System.Windows.Forms;
 using System.Runtime.CompilerServices;
 using System.Data.Odbc;
+using System.IO;
 using EDKB08_Single.edokadb;
 
 namespace EDKB08_Single
@@ -605,20 +606,213 @@ namespace EDKB08_Single
             Globals.conn_edoka.Execute("INSERT INTO importdaten (import_jobnr, import_eintragnr, indexdaten) VALUES (?, ?, ?)", Globals.Journal.Import_JobNr, datarow, string.Join("|", Globals.temp_indexdaten.Rows[datarow].ItemArray));
         }
 
-        private bool Check_EDOKA_Partner_Erfassen(int datarow) { throw new NotImplementedException(); }
-        private bool Check_Dokumentdaten(int datarow) { throw new NotImplementedException(); }
-        private int Get_VVPartner(string VVNr) { throw new NotImplementedException(); }
-        private int Get_EDOKA_Mitarbeiter(int datarow) { throw new NotImplementedException(); }
-        private int Get_EDOKA_Dokumenttypnr(int datarow) { throw new NotImplementedException(); }
-        private DataTable Cold_Werte(int Dokumenttypnr) { throw new NotImplementedException(); }
-        private int Dokumentstatus_erstellen_und_Status_Setzen(int datarow, bool Setzen, int BLKunde) { throw new NotImplementedException(); }
-        private bool Dokument_in_DB_Sichern(string Dokumentid, int datarow, bool Eingangsarchivierung = true) { throw new NotImplementedException(); }
-        private void COLD_Index_Sichern(int Indexset, string Dokumentid) { throw new NotImplementedException(); }
-        private void Update_DokumentColdIndexwert(string Dokumentid, int Indexset, int Indexnr, string Indexwert) { throw new NotImplementedException(); }
-        private void Update_FANummer(int datarow) { throw new NotImplementedException(); }
-        private void insert_fa_bcimport(string Dokumentid, int datarow, string Extension) { throw new NotImplementedException(); }
-        private void Insert_Dokumentwerte(int datarow) { throw new NotImplementedException(); }
-        private void Insert_Bedingte_Retournierung(int datarow) { throw new NotImplementedException(); }
+        /// <summary>
+        /// Erfasst den Partner der Spalte 1 mit dem Namen der Spalte 5.
+        /// </summary>
+        private bool Check_EDOKA_Partner_Erfassen(int datarow)
+        {
+            int Partnernr;
+            if (!int.TryParse(Convert.ToString(IndexData.Rows[datarow][1]), out Partnernr) || Convert.ToString(IndexData.Rows[datarow][5]) == "")
+            {
+                return false;
+            }
+            clsPartner edk_partner = new clsPartner();
+            try
+            {
+                edk_partner.cpMainConnectionProvider = Globals.conn_edoka;
+                edk_partner.iNRPAR00 = Partnernr;
+                edk_partner.sName = Convert.ToString(IndexData.Rows[datarow][5]);
+                edk_partner.Insert();
+                return true;
+            }
+            catch (Exception)
+            {
+                return false;
+            }
+            finally
+            {
+                edk_partner.Dispose();
+            }
+        }
+
+        /// <summary>
+        /// UPD und DEL brauchen keine Dokumentdaten. Sonst muss die Datei der Spalte 12 vorhanden sein, und
+        /// ein ADD ohne Barcode, das nicht von EDKB09 kommt, braucht einen Dokumenttyp.
+        /// </summary>
+        private bool Check_Dokumentdaten(int datarow)
+        {
+            string Fehlt = "";
+            if (Fnkt == "UPD" || Fnkt == "DEL")
+            {
+                return true;
+            }
+            if (!File.Exists(Convert.ToString(IndexData.Rows[datarow][12])))
+            {
+                Fehlt = "Datei " + IndexData.Rows[datarow][12] + " nicht vorhanden.";
+            }
+            else if (Fnkt == "ADD" && !BarcodeImport && Convert.ToString(Globals.Herkunftsapplikation.Rows[0][1]) != "EDKB09" && Get_EDOKA_Dokumenttypnr(datarow) == 0)
+            {
+                Fehlt = "Dokumenttyp " + IndexData.Rows[datarow][11] + " in EDOKA nicht vorhanden.";
+            }
+            if (Fehlt == "")
+            {
+                return true;
+            }
+            Globals.Fehler = 2;
+            Globals.Journal.Insert_Journal(Convert.ToString(datarow), Convert.ToString(IndexData.Rows[datarow][1]), Convert.ToString(IndexData.Rows[datarow][11]), Convert.ToString(IndexData.Rows[datarow][12]), Convert.ToString(Globals.Fehler), "Dokumentdaten fehlerhaft: " + Fehlt, "", "");
+            return false;
+        }
+
+        /// <summary>
+        /// Der Partner der VV-Beziehung, 0 wenn keine vorhanden ist.
+        /// </summary>
+        private int Get_VVPartner(string VVNr)
+        {
+            clsVV edk_VV = new clsVV();
+            try
+            {
+                edk_VV.cpMainConnectionProvider = Globals.conn_edoka;
+                edk_VV.sVvnr = VVNr;
+                edk_VV.SelectOne();
+                return edk_VV.iNrpar00.IsNull ? 0 : edk_VV.iNrpar00.Value;
+            }
+            finally
+            {
+                edk_VV.Dispose();
+            }
+        }
+
+        /// <summary>
+        /// Die Mitarbeiternr der Benutzerid in Spalte 6, 0 wenn keine vorhanden ist.
+        /// </summary>
+        private int Get_EDOKA_Mitarbeiter(int datarow)
+        {
+            DataTable Mitarbeiter = Globals.conn_edoka.Get_Daten("SELECT mitarbeiternr FROM mitarbeiter WHERE benutzerid = ?", Convert.ToString(IndexData.Rows[datarow][6]));
+            return Mitarbeiter.Rows.Count == 0 ? 0 : Convert.ToInt32(Mitarbeiter.Rows[0][0]);
+        }
+
+        /// <summary>
+        /// Der EDOKA-Dokumenttyp des Dateityps (Spalte 11) der Herkunftsapplikation, 0 wenn keiner zugeordnet ist.
+        /// </summary>
+        private int Get_EDOKA_Dokumenttypnr(int datarow)
+        {
+            DataTable Zuordnung = Globals.conn_edoka.Get_Daten("SELECT dokumenttypnr FROM dokumenttyp_zuordnung WHERE applikation = ? AND dateityp = ?", Convert.ToString(Globals.Herkunftsapplikation.Rows[0][1]), Convert.ToString(IndexData.Rows[datarow][11]));
+            return Zuordnung.Rows.Count == 0 ? 0 : Convert.ToInt32(Zuordnung.Rows[0][0]);
+        }
+
+        /// <summary>
+        /// Coldfolder und Coldschema des Dokumenttyps.
+        /// </summary>
+        private DataTable Cold_Werte(int Dokumenttypnr)
+        {
+            return Globals.conn_edoka.Get_Daten("SELECT coldfolder, coldschema FROM dokumenttyp WHERE dokumenttypnr = ?", Dokumenttypnr);
+        }
+
+        /// <summary>
+        /// Legt den Startstatus des Dokumenttyps als Dokumentstatus an: für BL-Kunden den _bl, bei der
+        /// Retour-Statussequenz den _bck, sonst den ersten. Gibt die neue Dokument_statusnr zurück.
+        /// </summary>
+        private int Dokumentstatus_erstellen_und_Status_Setzen(int datarow, bool Setzen, int BLKunde)
+        {
+            DataTable Typ = Globals.conn_edoka.Get_Daten("SELECT t.status_bezeichnungnr, t.status_bezeichnungnr_bck, t.status_bezeichnungnr_bl FROM dokument d JOIN dokumenttyp t ON t.dokumenttypnr = d.dokumenttypnr WHERE d.dokumentid = ?", Dokumentid);
+            clsDokument_status Dokstatus = new clsDokument_status();
+            try
+            {
+                Dokstatus.cpMainConnectionProvider = Globals.conn_edoka;
+                Dokstatus.iDokument_statusnr = Globals.DivFnkt.Get_Schluessel("dokument_statusnr");
+                Dokstatus.sDokumentid = Dokumentid;
+                Dokstatus.iStatus_bezeichnungnr = Convert.ToInt32(Typ.Rows[0][BLKunde == 1 ? 2 : bckstatussequenz ? 1 : 0]);
+                Dokstatus.daErstellt_am = DateTime.Now;
+                Dokstatus.iMitarbeiternr = Globals.Mitarbeiternr;
+                Dokstatus.Insert();
+                if (Setzen)
+                {
+                    Status_Bereit_Zur_Eingangsarchivierung = Convert.ToBoolean(Globals.conn_edoka.Get_Daten("SELECT bereit_zur_eingangsarchivierung FROM status_bezeichnung WHERE status_bezeichnungnr = ?", Dokstatus.iStatus_bezeichnungnr.Value).Rows[0][0]);
+                }
+                return Dokstatus.iDokument_statusnr.Value;
+            }
+            finally
+            {
+                Dokstatus.Dispose();
+            }
+        }
+
+        /// <summary>
+        /// Speichert die Datei der Spalte 12 unter der Dokumentid; eine gespeicherte wird ersetzt.
+        /// </summary>
+        private bool Dokument_in_DB_Sichern(string Dokumentid, int datarow, bool Eingangsarchivierung = true)
+        {
+            byte[] Datei;
+            try
+            {
+                Datei = File.ReadAllBytes(Convert.ToString(IndexData.Rows[datarow][12]));
+            }
+            catch (Exception)
+            {
+                return false;
+            }
+            Globals.conn_edoka.Execute("DELETE FROM dokument_datei WHERE dokumentid = ?", Dokumentid);
+            Globals.conn_edoka.Execute("INSERT INTO dokument_datei (dokumentid, datei, eingangsarchivierung) VALUES (?, ?, ?)", Dokumentid, Datei, Eingangsarchivierung);
+            return true;
+        }
+
+        /// <summary>
+        /// Schreibt die Indexwerte 1 (Dokumentid), 2 (Partner), 4 (Dokumenttyp) und 5 (Archivierungsdatum)
+        /// des Indexsets aus dem gespeicherten Dokument.
+        /// </summary>
+        private void COLD_Index_Sichern(int Indexset, string Dokumentid)
+        {
+            DataRow Dokument = Globals.conn_edoka.Get_Daten("SELECT dokumentid, nrpar00, dokumenttypnr, archivierungsdatum FROM dokument WHERE dokumentid = ?", Dokumentid).Rows[0];
+            Update_DokumentColdIndexwert(Dokumentid, Indexset, 1, Convert.ToString(Dokument[0]));
+            Update_DokumentColdIndexwert(Dokumentid, Indexset, 2, Convert.ToString(Dokument[1]));
+            Update_DokumentColdIndexwert(Dokumentid, Indexset, 4, Convert.ToString(Dokument[2]));
+            Update_DokumentColdIndexwert(Dokumentid, Indexset, 5, Convert.ToDateTime(Dokument[3]).ToString("yyyy-MM-dd"));
+        }
+
+        /// <summary>
+        /// Setzt einen Cold-Indexwert; ein fehlender wird eingefügt.
+        /// </summary>
+        private void Update_DokumentColdIndexwert(string Dokumentid, int Indexset, int Indexnr, string Indexwert)
+        {
+            if (Globals.conn_edoka.Execute("UPDATE coldindex SET indexwert = ? WHERE dokumentid = ? AND indexset = ? AND indexnr = ?", Indexwert, Dokumentid, Indexset, Indexnr) == 0)
+            {
+                Globals.conn_edoka.Execute("INSERT INTO coldindex (dokumentid, indexset, indexnr, indexwert) VALUES (?, ?, ?, ?)", Dokumentid, Indexset, Indexnr, Indexwert);
+            }
+        }
+
+        /// <summary>
+        /// Die FA-Nummer des Dokuments ist der Dateiname der Spalte 12.
+        /// </summary>
+        private void Update_FANummer(int datarow)
+        {
+            Globals.conn_edoka.Execute("UPDATE dokument SET fanummer = ? WHERE dokumentid = ?", Convert.ToString(IndexData.Rows[datarow][12]), Dokumentid);
+        }
+
+        private void insert_fa_bcimport(string Dokumentid, int datarow, string Extension)
+        {
+            Globals.conn_edoka.Execute("INSERT INTO fa_bcimport (dokumentid, dateiname, extension, importiert_am) VALUES (?, ?, ?, ?)", Dokumentid, Convert.ToString(IndexData.Rows[datarow][12]), Extension, DateTime.Now);
+        }
+
+        /// <summary>
+        /// Speichert die nicht leeren Dokumentwerte 1-3 der Zeile; ein gespeicherter Wert wird ersetzt.
+        /// </summary>
+        private void Insert_Dokumentwerte(int datarow)
+        {
+            for (int Wertnr = 1; Wertnr <= 3; Wertnr++)
+            {
+                string Wert = Convert.ToString(IndexData.Rows[datarow]["Dokumentwert" + Wertnr]);
+                if (Wert != "")
+                {
+                    Globals.conn_edoka.Execute("DELETE FROM dokumentwert WHERE dokumentid = ? AND wertnr = ?", Dokumentid, Wertnr);
+                    Globals.conn_edoka.Execute("INSERT INTO dokumentwert (dokumentid, wertnr, wert) VALUES (?, ?, ?)", Dokumentid, Wertnr, Wert);
+                }
+            }
+        }
+
+        private void Insert_Bedingte_Retournierung(int datarow)
+        {
+            Globals.conn_edoka.Execute("UPDATE dokument SET bedrdokumentid = ? WHERE dokumentid = ?", Convert.ToString(IndexData.Rows[datarow]["DokumentidBdr"]), Dokumentid);
+        }
         private string get_bcdokumentid(int Barcode) { throw new NotImplementedException(); }
         private bool Check_Dokumentwert(string Barcode, int datarow, string Dokumentid) { throw new NotImplementedException(); }
         private void Update_FANummer_Barcodeimport(int datarow) { throw new NotImplementedException(); }

@@ -71,6 +71,25 @@ namespace EDKB08Single.Tests
                 return Verbindung.Get_Daten(sql, Werte);
         }
 
+        protected string[] Texte()
+        {
+            return Journal.Select().Select(z => z["Statustext"].ToString()).ToArray();
+        }
+
+        protected static object Wert(string sql, params object[] Werte)
+        {
+            DataTable Daten = Lese(sql, Werte);
+            return Daten.Rows.Count == 0 ? null : Daten.Rows[0][0];
+        }
+
+        /// <summary>
+        /// Die Zeilen einer Abfrage, ihre Werte je Zeile mit "|" verbunden.
+        /// </summary>
+        protected static string[] Zeilen(string sql, params object[] Werte)
+        {
+            return Lese(sql, Werte).Select().Select(z => string.Join("|", z.ItemArray)).ToArray();
+        }
+
         public void Dispose()
         {
             Directory.Delete(Arbeit, true);
