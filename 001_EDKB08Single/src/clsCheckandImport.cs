@@ -4,7 +4,10 @@ using System.Data.SqlClient;
 using System.Windows.Forms;
 using System.Runtime.CompilerServices;
 using System.Data.Odbc;
+using System.Configuration;
 using System.IO;
+using System.Net.Configuration;
+using System.Net.Mail;
 using EDKB08_Single.edokadb;
 
 namespace EDKB08_Single
@@ -813,10 +816,53 @@ namespace EDKB08_Single
         {
             Globals.conn_edoka.Execute("UPDATE dokument SET bedrdokumentid = ? WHERE dokumentid = ?", Convert.ToString(IndexData.Rows[datarow]["DokumentidBdr"]), Dokumentid);
         }
-        private string get_bcdokumentid(int Barcode) { throw new NotImplementedException(); }
-        private bool Check_Dokumentwert(string Barcode, int datarow, string Dokumentid) { throw new NotImplementedException(); }
-        private void Update_FANummer_Barcodeimport(int datarow) { throw new NotImplementedException(); }
-        private void send_deleted_mail(string Adresse, string Dokumentid) { throw new NotImplementedException(); }
+        /// <summary>
+        /// Die Dokumentid der Barcodenummer; ohne Eintrag wird eine Exception geworfen.
+        /// </summary>
+        private string get_bcdokumentid(int Barcode)
+        {
+            return Convert.ToString(Globals.conn_edoka.Get_Daten("SELECT dokumentid FROM barcode WHERE barcodenr = ?", Barcode).Rows[0][0]);
+        }
+
+        /// <summary>
+        /// Jeder nicht leere Dokumentwert 1-3 der Zeile muss dem gespeicherten Wert des Dokuments entsprechen.
+        /// </summary>
+        private bool Check_Dokumentwert(string Barcode, int datarow, string Dokumentid)
+        {
+            for (int Wertnr = 1; Wertnr <= 3; Wertnr++)
+            {
+                string Wert = Convert.ToString(IndexData.Rows[datarow]["Dokumentwert" + Wertnr]);
+                if (Wert == "")
+                {
+                    continue;
+                }
+                DataTable Gespeichert = Globals.conn_edoka.Get_Daten("SELECT wert FROM dokumentwert WHERE dokumentid = ? AND wertnr = ?", Dokumentid, Wertnr);
+                if (Gespeichert.Rows.Count == 0 || Convert.ToString(Gespeichert.Rows[0][0]) != Wert)
+                {
+                    Globals.Fehler = 8;
+                    Globals.Journal.Insert_Journal(Convert.ToString(datarow), "", "", "", Convert.ToString(Globals.Fehler), "Dokumentwert " + Wertnr + ": " + Wert + " entspricht nicht dem Dokument des Barcodes " + Barcode + ".", Dokumentid, "");
+                    return false;
+                }
+            }
+            return true;
+        }
+
+        private void Update_FANummer_Barcodeimport(int datarow)
+        {
+            Update_FANummer(datarow);
+        }
+
+        /// <summary>
+        /// Meldet ein bereits gelöschtes Dokument per Mail über den SMTP-Server der App.config.
+        /// </summary>
+        private void send_deleted_mail(string Adresse, string Dokumentid)
+        {
+            SmtpSection Smtp = (SmtpSection)ConfigurationManager.GetSection("system.net/mailSettings/smtp");
+            using (SmtpClient Client = new SmtpClient())
+            {
+                Client.Send(Smtp.From, Adresse, "EDKB08: Dokument " + Dokumentid + " bereits gelöscht/aufgehoben", "Für das Dokument " + Dokumentid + " wurde ein Barcode-Import durchgeführt, es ist aber bereits gelöscht/aufgehoben.");
+            }
+        }
         private bool get_edoka_dokument(int Modus, string Wert, int datarow) { throw new NotImplementedException(); }
         private void Update_Dokumentwerte(int datarow) { throw new NotImplementedException(); }
         private void Delete_Dokument(int datarow) { throw new NotImplementedException(); }
