@@ -863,9 +863,45 @@ namespace EDKB08_Single
                 Client.Send(Smtp.From, Adresse, "EDKB08: Dokument " + Dokumentid + " bereits gelöscht/aufgehoben", "Für das Dokument " + Dokumentid + " wurde ein Barcode-Import durchgeführt, es ist aber bereits gelöscht/aufgehoben.");
             }
         }
-        private bool get_edoka_dokument(int Modus, string Wert, int datarow) { throw new NotImplementedException(); }
-        private void Update_Dokumentwerte(int datarow) { throw new NotImplementedException(); }
-        private void Delete_Dokument(int datarow) { throw new NotImplementedException(); }
-        private void Replace_Dokument(int datarow) { throw new NotImplementedException(); }
+        /// <summary>
+        /// Sucht das aktive Dokument: Modus 1 über die Dokumentid, Modus 2 über die FA-Nummer.
+        /// </summary>
+        private bool get_edoka_dokument(int Modus, string Wert, int datarow)
+        {
+            DataTable Dokument = Globals.conn_edoka.Get_Daten("SELECT dokumentid FROM dokument WHERE aktiv AND " + (Modus == 1 ? "dokumentid" : "fanummer") + " = ?", Wert);
+            if (Dokument.Rows.Count > 0)
+            {
+                Dokumentid = Convert.ToString(Dokument.Rows[0][0]);
+                return true;
+            }
+            Globals.Fehler = 9;
+            Globals.Journal.Insert_Journal(Convert.ToString(datarow), Convert.ToString(IndexData.Rows[datarow][1]), "", Convert.ToString(IndexData.Rows[datarow][12]), Convert.ToString(Globals.Fehler), "Dokument " + Wert + " in EDOKA nicht vorhanden.", "", "");
+            return false;
+        }
+
+        private void Update_Dokumentwerte(int datarow)
+        {
+            Insert_Dokumentwerte(datarow);
+            Globals.Journal.Insert_Journal(Convert.ToString(datarow), Convert.ToString(IndexData.Rows[datarow][1]), "", Convert.ToString(IndexData.Rows[datarow][12]), "0", "Dokumentwerte erfolgreich aktualisiert", Dokumentid, "");
+        }
+
+        private void Delete_Dokument(int datarow)
+        {
+            Globals.conn_edoka.Execute("UPDATE dokument SET aktiv = ?, mutiertam = ? WHERE dokumentid = ?", false, DateTime.Now, Dokumentid);
+            Globals.Journal.Insert_Journal(Convert.ToString(datarow), Convert.ToString(IndexData.Rows[datarow][1]), "", Convert.ToString(IndexData.Rows[datarow][12]), "0", "Dokument erfolgreich gelöscht", Dokumentid, "");
+        }
+
+        private void Replace_Dokument(int datarow)
+        {
+            if (Dokument_in_DB_Sichern(Dokumentid, datarow, false))
+            {
+                Globals.Journal.Insert_Journal(Convert.ToString(datarow), Convert.ToString(IndexData.Rows[datarow][1]), "", Convert.ToString(IndexData.Rows[datarow][12]), "0", "Dokument erfolgreich ersetzt", Dokumentid, "");
+            }
+            else
+            {
+                Globals.Fehler = 2;
+                Globals.Journal.Insert_Journal(Convert.ToString(datarow), Convert.ToString(IndexData.Rows[datarow][1]), "", Convert.ToString(IndexData.Rows[datarow][12]), Convert.ToString(Globals.Fehler), "Dokument konnte nicht ersetzt werden: " + IndexData.Rows[datarow][12], Dokumentid, "");
+            }
+        }
         }
 }
