@@ -191,6 +191,9 @@ namespace EDKB08_Single
            
             string Importstate;
 
+            // Every row starts as no barcode import; Check_Partnerzuordnung sets the flag for its own row.
+            BarcodeImport = false;
+
             // The function code is in column 0, upper-cased. Check_Funktion also stores it in
             // Fnkt, which the checks below test.
             if ((Check_Funktion(Microsoft.VisualBasic.Strings.UCase(Convert.ToString(IndexData.Rows[datarow][0]))) == false))
@@ -275,7 +278,6 @@ namespace EDKB08_Single
                    
 
                         // The flag is reset so the next row is not treated as a barcode import.
-                        // This happens only when the import succeeds.
                         BarcodeImport = false;
                         }
                     catch (Exception ex)
