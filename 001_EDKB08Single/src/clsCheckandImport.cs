@@ -116,9 +116,9 @@ namespace EDKB08_Single
 
                     sSerienbriefNr = Convert.ToString(0);
 
-                    // IndexOf > 1 needs the semicolon at position 2 or later. A semicolon at
-                    // position 0 or 1, or none at all, leaves the number at 0.
-                    if (s.IndexOf(";") > 1)
+                    // IndexOf > 0 needs a prefix before the semicolon. A leading semicolon, or
+                    // none at all, leaves the number at 0.
+                    if (s.IndexOf(";") > 0)
                     {
                         sourcearray = s.Split(new char[] { ';' });
                         sSerienbriefNr = sourcearray[1].ToString();

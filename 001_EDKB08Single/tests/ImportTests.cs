@@ -74,13 +74,13 @@ namespace EDKB08Single.Tests
         public void EDKB09_importiert_mit_eigener_Id_und_prueft_den_Serienbrief()
         {
             string Brief = Datei("brief.pdf", "Inhalt");
-            Assert.Equal(0, Starte("EDKB09", "Funktion=ADD|Partnernr=1001|Dokumentid=SB500-1|Dokumenttypnr=200|Bezeichnung=Zinsbrief|BLKunde=1|DokumentidBdr=SB500-R|Dokumentwert2=SB;500|Dateiname=" + Brief));
+            Assert.Equal(0, Starte("EDKB09", "Funktion=ADD|Partnernr=1001|Dokumentid=SB500-1|Dokumenttypnr=200|Bezeichnung=Zinsbrief|BLKunde=1|DokumentidBdr=SB500-R|Dokumentwert2=S;500|Dateiname=" + Brief));
 
             Assert.Equal(new[] { "Dokument erfolgreich importiert", "EDKB09: Dok-Import erfolgreich SBNr 500 Bestaetigt: 1 Importiert: 1" }, Texte());
             Assert.Equal(new[] { "200|Zinsbrief|True|True|SB500-R|3" }, Zeilen("SELECT d.dokumenttypnr, d.bezeichnung, d.bl_scan, d.bldossier, d.bedrdokumentid, s.status_bezeichnungnr FROM dokument d JOIN dokument_status s ON s.dokument_statusnr = d.statusnr WHERE d.dokumentid = 'SB500-1'"));
 
             Db("UPDATE edex_sb_serienbrief SET bestaetigt = 2");
-            Starte("EDKB09", "Funktion=ADD|Partnernr=1001|Dokumentid=SB500-2|Dokumenttypnr=100|BLKunde=0|Dokumentwert2=SB;500|Dateiname=" + Brief);
+            Starte("EDKB09", "Funktion=ADD|Partnernr=1001|Dokumentid=SB500-2|Dokumenttypnr=100|BLKunde=0|Dokumentwert2=S;500|Dateiname=" + Brief);
             Assert.Equal("EDKB09: Dok-Import fehlerhaft SBNr 500 Bestaetigt: 2 Importiert: 1", Texte().Last());
         }
 
