@@ -5,7 +5,6 @@ namespace EDKB08Single.Tests
 {
     public class AenderungTests : TestBasis
     {
-        private const string Id1 = "OFFEDK0000000000000001";
         private readonly string Brief;
 
         public AenderungTests()
@@ -44,7 +43,7 @@ namespace EDKB08Single.Tests
         [Fact]
         public void Kein_aktives_Dokument_gibt_Fehler_9()
         {
-            Db("UPDATE dokument SET aktiv = false WHERE dokumentid = '" + Id1 + "'");
+            Db("UPDATE dokument SET aktiv = false WHERE dokumentid = ?", Id1);
             Assert.Equal(9, Starte("SCAN", "Funktion=UPD|Dokumentid=" + Id1 + "|Dokumentwert1=EUR", "Funktion=DEL|Dateiname=/keine/fa.pdf"));
 
             Assert.Equal(new[] { "Dokument " + Id1 + " in EDOKA nicht vorhanden.", "Dokument /keine/fa.pdf in EDOKA nicht vorhanden." }, Texte());

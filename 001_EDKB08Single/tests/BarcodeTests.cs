@@ -9,7 +9,6 @@ namespace EDKB08Single.Tests
 {
     public class BarcodeTests : TestBasis
     {
-        private const string Id1 = "OFFEDK0000000000000001";
         private readonly string Scan;
 
         public BarcodeTests()
@@ -25,7 +24,7 @@ namespace EDKB08Single.Tests
 
             Assert.Equal(new[] { "BarcodeImport erfolgreich", "Dokument erfolgreich importiert" }, Texte());
             Assert.Equal("1001", Journal.Rows[0]["Partnernr"]);
-            Assert.Equal("Scan", Encoding.UTF8.GetString((byte[])Wert("SELECT datei FROM dokument_datei WHERE dokumentid = 'EDKIMP0000000000000001' AND eingangsarchivierung")));
+            Assert.Equal("Scan", Encoding.UTF8.GetString((byte[])Wert("SELECT datei FROM dokument_datei WHERE dokumentid = ? AND eingangsarchivierung", "EDKIMP0000000000000001")));
             Assert.Equal(new[] { "1|" + Scan + "|True" }, Zeilen("SELECT status_edoka_batch_eingang, fanummer, datum_eingangsarchivierung IS NOT NULL FROM dokument"));
             Assert.Equal(new[] { "10|EDKIMP0000000000000001", "11|42" }, Zeilen("SELECT indexnr, indexwert FROM coldindex WHERE indexset = 2 ORDER BY indexnr"));
             Assert.Equal(new[] { Id1 + "|" + Scan + "|pdf" }, Zeilen("SELECT dokumentid, dateiname, extension FROM fa_bcimport"));

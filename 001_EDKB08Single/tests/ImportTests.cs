@@ -7,7 +7,6 @@ namespace EDKB08Single.Tests
 {
     public class ImportTests : TestBasis
     {
-        private const string Id1 = "OFFEDK0000000000000001";
 
         [Fact]
         public void ADD_ueber_Partnernr_importiert_das_Dokument()
@@ -77,7 +76,7 @@ namespace EDKB08Single.Tests
             Assert.Equal(0, Starte("EDKB09", "Funktion=ADD|Partnernr=1001|Dokumentid=SB500-1|Dokumenttypnr=200|Bezeichnung=Zinsbrief|BLKunde=1|DokumentidBdr=SB500-R|Dokumentwert2=S;500|Dateiname=" + Brief));
 
             Assert.Equal(new[] { "Dokument erfolgreich importiert", "EDKB09: Dok-Import erfolgreich SBNr 500 Bestaetigt: 1 Importiert: 1" }, Texte());
-            Assert.Equal(new[] { "200|Zinsbrief|True|True|SB500-R|3" }, Zeilen("SELECT d.dokumenttypnr, d.bezeichnung, d.bl_scan, d.bldossier, d.bedrdokumentid, s.status_bezeichnungnr FROM dokument d JOIN dokument_status s ON s.dokument_statusnr = d.statusnr WHERE d.dokumentid = 'SB500-1'"));
+            Assert.Equal(new[] { "200|Zinsbrief|True|True|SB500-R|3" }, Zeilen("SELECT d.dokumenttypnr, d.bezeichnung, d.bl_scan, d.bldossier, d.bedrdokumentid, s.status_bezeichnungnr FROM dokument d JOIN dokument_status s ON s.dokument_statusnr = d.statusnr WHERE d.dokumentid = ?", "SB500-1"));
 
             Db("UPDATE edex_sb_serienbrief SET bestaetigt = 2");
             Starte("EDKB09", "Funktion=ADD|Partnernr=1001|Dokumentid=SB500-2|Dokumenttypnr=100|BLKunde=0|Dokumentwert2=S;500|Dateiname=" + Brief);

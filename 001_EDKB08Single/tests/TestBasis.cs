@@ -18,6 +18,7 @@ namespace EDKB08Single.Tests
     /// </summary>
     public abstract class TestBasis : IDisposable
     {
+        protected const string Id1 = "OFFEDK0000000000000001";
         protected static readonly string Wurzel = Ordner();
         protected readonly string Arbeit = Path.Combine(Path.GetTempPath(), "edkb08test_" + Guid.NewGuid().ToString("N"));
         protected DataTable Journal;
@@ -59,10 +60,10 @@ namespace EDKB08Single.Tests
             return Pfad;
         }
 
-        protected static void Db(string sql)
+        protected static void Db(string sql, params object[] Werte)
         {
             using (clsConnectionProvider Verbindung = new clsConnectionProvider())
-                Verbindung.Execute(sql);
+                Verbindung.Execute(sql, Werte);
         }
 
         protected static DataTable Lese(string sql, params object[] Werte)
@@ -78,8 +79,7 @@ namespace EDKB08Single.Tests
 
         protected static object Wert(string sql, params object[] Werte)
         {
-            DataTable Daten = Lese(sql, Werte);
-            return Daten.Rows.Count == 0 ? null : Daten.Rows[0][0];
+            return Lese(sql, Werte).Rows[0][0];
         }
 
         /// <summary>
