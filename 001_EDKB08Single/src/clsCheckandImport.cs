@@ -818,6 +818,7 @@ namespace EDKB08_Single
         {
             Globals.conn_edoka.Execute("UPDATE dokument SET bedrdokumentid = ? WHERE dokumentid = ?", Convert.ToString(IndexData.Rows[datarow]["DokumentidBdr"]), Dokumentid);
         }
+
         /// <summary>
         /// Die Dokumentid der Barcodenummer; ohne Eintrag wird eine Exception geworfen.
         /// </summary>
@@ -865,6 +866,7 @@ namespace EDKB08_Single
                 Client.Send(Smtp.From, Adresse, "EDKB08: Dokument " + Dokumentid + " bereits gelöscht/aufgehoben", "Für das Dokument " + Dokumentid + " wurde ein Barcode-Import durchgeführt, es ist aber bereits gelöscht/aufgehoben.");
             }
         }
+
         /// <summary>
         /// Sucht das aktive Dokument: Modus 1 über die Dokumentid, Modus 2 über die FA-Nummer.
         /// </summary>
