@@ -42,7 +42,7 @@ namespace EDKB08Single.Tests
         }
 
         [Fact]
-        public void Geloeschtes_Dokument_wird_gemeldet_und_per_Mail_an_Reserve_1()
+        public async Task Geloeschtes_Dokument_wird_gemeldet_und_per_Mail_an_Reserve_1()
         {
             Db("UPDATE dokument SET aktiv = false");
             TcpListener Server = new TcpListener(IPAddress.Loopback, 25);
@@ -52,10 +52,10 @@ namespace EDKB08Single.Tests
             Assert.Equal(0, Starte("SCAN", "Funktion=ADD|Barcode=0000000000000001|Dateiname=" + Scan));
 
             Assert.Contains("Dokument bereits gelöscht/aufgehoben", Texte());
-            Assert.True(Mail.Wait(10000));
+            Assert.Same(Mail, await Task.WhenAny(Mail, Task.Delay(10000)));
             Server.Stop();
-            Assert.Contains("RCPT TO:<archiv@localhost>", Mail.Result);
-            Assert.Contains(Id1, Mail.Result);
+            Assert.Contains("RCPT TO:<archiv@localhost>", await Mail);
+            Assert.Contains(Id1, await Mail);
         }
 
         /// <summary>
