@@ -204,10 +204,9 @@ namespace EDKB08_Single
 
                 return false;
             }
-            // The single & does not short-circuit, so Check_Partnerzuordnung runs for every row,
-            // not only ADD rows. It can set Fehler, write to the journal, rewrite column 1 and set
-            // BarcodeImport for UPD, DEL and REPL rows too.
-            if (Fnkt == "ADD" & Check_Partnerzuordnung(datarow) == false)
+            // Only ADD rows need a partner, so Check_Partnerzuordnung runs for them alone; UPD, DEL
+            // and REPL rows find their document below.
+            if (Fnkt == "ADD" && Check_Partnerzuordnung(datarow) == false)
                 {
                 // A barcode row whose partner could not be resolved stops here, and no EDOKA
                 // partner is captured for it.
@@ -263,10 +262,9 @@ namespace EDKB08_Single
                     {
                     try
                         {
-                        Import_Dokument(datarow);
-                        // This condition is always true, so document values are inserted after
-                        // every successful import.
-                        if (BarcodeImport == false || BarcodeImport == true)
+                        // Document values and the success line follow only an import that
+                        // succeeded; the barcode condition is always true.
+                        if (Import_Dokument(datarow) && (BarcodeImport == false || BarcodeImport == true))
                             {
                             Insert_Dokumentwerte(datarow);
 

@@ -16,7 +16,7 @@ namespace EDKB08Single.Tests
         [Fact]
         public void UPD_ersetzt_die_Dokumentwerte()
         {
-            Assert.Equal(0, Starte("SCAN", "Funktion=UPD|Dokumentid=" + Id1 + "|Dokumentwert1=EUR|Dokumentwert2=7"));
+            Assert.Equal(0, Starte("SCAN", "Funktion=UPD|Partnernr=9999|Dokumentid=" + Id1 + "|Dokumentwert1=EUR|Dokumentwert2=7"));
 
             Assert.Equal(new[] { "Dokumentwerte erfolgreich aktualisiert" }, Texte());
             Assert.Equal(new[] { "1|EUR", "2|7" }, Zeilen("SELECT wertnr, wert FROM dokumentwert WHERE dokumentid = ? ORDER BY wertnr", Id1));
