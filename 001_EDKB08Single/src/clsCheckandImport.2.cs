@@ -34,7 +34,7 @@ namespace EDKB08_Single
                     try
                     {
                         // If the value is not numeric or the lookup fails, the exception is
-                        // swallowed and Dokumentid keeps whatever value it already held.
+                        // passed on, so that no other document's id is used; the row fails with -17.
                         Dokumentid = get_bcdokumentid(Conversions.ToInteger(IndexData.Rows[datarow][3]));
                     }
                     catch (Exception ex1)
@@ -42,6 +42,7 @@ namespace EDKB08_Single
                         {
                             ProjectData.SetProjectError(ex1);
                             ProjectData.ClearProjectError();
+                            throw;
                         }
                     }
 
@@ -399,6 +400,8 @@ namespace EDKB08_Single
                     if (Conversions.ToBoolean(Operators.ConditionalCompareObjectNotEqual(IndexData.Rows[datarow]["DokumentidBdr"], "", false)))
                         Insert_Bedingte_Retournierung(datarow);
                 }
+
+                Import_Dokument = true;
             }
 
             return Import_Dokument;

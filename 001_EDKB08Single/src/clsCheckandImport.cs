@@ -236,8 +236,8 @@ namespace EDKB08_Single
             if ((Fnkt == "UPD" || Fnkt == "DEL" || Fnkt == "REPL"))
                 {
                 // If column 22 is filled, the existing document is found by mode 1 with that
-                // value. Otherwise mode 2 is used with column 12. Only a mode 1 failure is
-                // tolerated for barcode imports.
+                // value. Otherwise mode 2 is used with column 12. BarcodeImport is set for ADD
+                // rows only, so here a failure of either mode stops the row.
                 if (Convert.ToString(IndexData.Rows[datarow][22]) != "")
                     {
                     if ((get_edoka_dokument(1, Convert.ToString(IndexData.Rows[datarow][22]), datarow) == false) && (BarcodeImport != true))

@@ -31,14 +31,15 @@ namespace EDKB08Single.Tests
         }
 
         [Fact]
-        public void Barcodenummer_unbekannter_Barcode_abweichender_Dokumentwert_und_die_Zeile_danach()
+        public void Barcodenummer_unbekannter_Barcode_abweichender_Dokumentwert_fehlende_Datei_und_die_Zeile_danach()
         {
-            Assert.Equal(8, Starte("SCAN", "Funktion=ADD|Barcode=4711|Dateiname=" + Scan, "Funktion=ADD|Barcode=9999|Dateiname=" + Scan, "Funktion=ADD|Barcode=0000000000000001|Dokumentwert1=EUR|Dateiname=" + Scan, "Funktion=ADD|Partnernr=1002|Dateityp=KA|Dateiname=" + Scan));
+            Assert.Equal(8, Starte("SCAN", "Funktion=ADD|Barcode=4711|Dateiname=" + Scan, "Funktion=ADD|Barcode=0000000000000001|Dateiname=/gibt/es/nicht.pdf", "Funktion=ADD|Barcode=9999|Dateiname=" + Scan, "Funktion=ADD|Barcode=0000000000000001|Dokumentwert1=EUR|Dateiname=" + Scan, "Funktion=ADD|Partnernr=1002|Dateityp=KA|Dateiname=" + Scan));
 
             Assert.Equal(new[] { "BarcodeImport erfolgreich", "Dokument erfolgreich importiert",
+                "Dokumentdaten fehlerhaft: Datei /gibt/es/nicht.pdf nicht vorhanden.",
                 "Partnerzuordung über BarcodeID: 9999 Dokument in EDOKA nicht vorhanden.",
                 "Dokumentwert 1: EUR entspricht nicht dem Dokument des Barcodes 0000000000000001.", "Dokument erfolgreich importiert" }, Texte());
-            Assert.Equal(new[] { "5", "8" }, new[] { Journal.Rows[2]["Status"], Journal.Rows[3]["Status"] });
+            Assert.Equal(new[] { "2", "5", "8" }, new[] { Journal.Rows[2]["Status"], Journal.Rows[3]["Status"], Journal.Rows[4]["Status"] });
         }
 
         [Fact]
