@@ -576,8 +576,9 @@ namespace EDKB08_Single
                     }
                 catch (Exception ex)
                     {
-                    // This journals the current Fehler value without setting a new code, and the
-                    // method then continues to the cost-centre check.
+                    // A document that cannot be read is error 5 too; the method then continues to
+                    // the cost-centre check.
+                    Globals.Fehler = 5;
                     Globals.Journal.Insert_Journal(Convert.ToString(datarow), "", "", "", Convert.ToString(Globals.Fehler), Convert.ToString("Partnerzuordung über BarcodeID: " + IndexData.Rows[datarow][3] + " Dokument in EDOKA nicht vorhanden." + ex.Message), "", "");
                     }
                 finally
