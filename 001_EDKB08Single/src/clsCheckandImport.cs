@@ -114,18 +114,18 @@ namespace EDKB08_Single
                     // field of Dokumentwert2. For example, "X;123" gives 123.
                     String s = IndexData.Rows[0]["Dokumentwert2"].ToString();
 
-                    sSerienbriefNr = Convert.ToString(0);
+                    sSerienbriefNr = "0";
 
                     // IndexOf > 0 needs a prefix before the semicolon. A leading semicolon, or
                     // none at all, leaves the number at 0.
                     if (s.IndexOf(";") > 0)
                     {
                         sourcearray = s.Split(new char[] { ';' });
-                        sSerienbriefNr = sourcearray[1].ToString();
+                        sSerienbriefNr = sourcearray[1];
 
                     }
 
-                    // A non-numeric number throws here, as does a missing iBestaetigt on line 117.
+                    // A non-numeric number throws here, as does a missing iBestaetigt below.
                     // Both are handled by the catch below, which only journals that the check
                     // could not be done.
                     serienbrief.iSerienbriefnr = Convert.ToInt32(sSerienbriefNr);
@@ -200,7 +200,7 @@ namespace EDKB08_Single
             {
                 Globals.Fehler = 1;
 
-                Globals.Journal.Insert_Journal(Convert.ToString(datarow), "", "", "", Convert.ToString(Globals.Fehler), Convert.ToString("Ungültige Funktion: " + IndexData.Rows[datarow][0]), "", "");
+                Globals.Journal.Insert_Journal(Convert.ToString(datarow), "", "", "", Convert.ToString(Globals.Fehler), "Ungültige Funktion: " + IndexData.Rows[datarow][0], "", "");
 
                 return false;
             }
@@ -218,7 +218,7 @@ namespace EDKB08_Single
                     {
                     Globals.Fehler = 7;
 
-                    Globals.Journal.Insert_Journal(Convert.ToString(datarow), "", "", "", Convert.ToString(Globals.Fehler), Convert.ToString("Erfassung des EDOKA-Partners ist fehlgeschlagen: " + IndexData.Rows[datarow][5]), "", "");
+                    Globals.Journal.Insert_Journal(Convert.ToString(datarow), "", "", "", Convert.ToString(Globals.Fehler), "Erfassung des EDOKA-Partners ist fehlgeschlagen: " + IndexData.Rows[datarow][5], "", "");
 
                     return false;
                     }
@@ -263,8 +263,8 @@ namespace EDKB08_Single
                     try
                         {
                         // Document values and the success line follow only an import that
-                        // succeeded; the barcode condition is always true.
-                        if (Import_Dokument(datarow) && (BarcodeImport == false || BarcodeImport == true))
+                        // succeeded.
+                        if (Import_Dokument(datarow))
                             {
                             Insert_Dokumentwerte(datarow);
 
@@ -283,7 +283,7 @@ namespace EDKB08_Single
                         // The exception is caught per row, so the loop continues with the next row
                         // after journaling -17.
                         Globals.Fehler = -17;
-                        Globals.Journal.Insert_Journal(Convert.ToString(datarow), Convert.ToString(IndexData.Rows[datarow][1]), Convert.ToString(IndexData.Rows[datarow][11]), Convert.ToString(IndexData.Rows[datarow][12]), Convert.ToString(-17), "Fehler beim Dokumentimport: " + ex.Message, Dokumentid, "");
+                        Globals.Journal.Insert_Journal(Convert.ToString(datarow), Convert.ToString(IndexData.Rows[datarow][1]), Convert.ToString(IndexData.Rows[datarow][11]), Convert.ToString(IndexData.Rows[datarow][12]), Convert.ToString(Globals.Fehler), "Fehler beim Dokumentimport: " + ex.Message, Dokumentid, "");
                         }
                     }
                 else
@@ -313,7 +313,6 @@ namespace EDKB08_Single
         private bool Check_Funktion(string Fnkt)
         {
 
-            this.Fnkt = "";
             this.Fnkt = Fnkt;
             string test;
             test = Microsoft.VisualBasic.Strings.UCase(Fnkt);
@@ -348,7 +347,7 @@ namespace EDKB08_Single
         private bool Check_Partnerzuordnung(int datarow)
         {
           
-            int FoundKst = default(int);
+            int VVPartner = 0;
            
             //**************************************************************************************************
             try
@@ -370,7 +369,7 @@ namespace EDKB08_Single
                         catch (Exception)
                         {
                             Globals.Fehler = 3;
-                            Globals.Journal.Insert_Journal(Convert.ToString(datarow), Convert.ToString(IndexData.Rows[datarow][1]), "", "", Convert.ToString(Globals.Fehler), Convert.ToString("Partnerzuordnung Partner: " + IndexData.Rows[datarow][1] + " in EDOKA nicht vorhanden."), "", "");
+                            Globals.Journal.Insert_Journal(Convert.ToString(datarow), Convert.ToString(IndexData.Rows[datarow][1]), "", "", Convert.ToString(Globals.Fehler), "Partnerzuordnung Partner: " + IndexData.Rows[datarow][1] + " in EDOKA nicht vorhanden.", "", "");
                             return false;
                         }
                         // TmpTable is a shared field and is overwritten by each lookup.
@@ -378,7 +377,7 @@ namespace EDKB08_Single
                         if (TmpTable.Rows.Count == 0)
                         {
                             Globals.Fehler = 3;
-                            Globals.Journal.Insert_Journal(Convert.ToString(datarow), Convert.ToString(IndexData.Rows[datarow][1]), "", "", Convert.ToString(Globals.Fehler), Convert.ToString("Partnerzuordnung Partner: " + IndexData.Rows[datarow][1] + " in EDOKA nicht vorhanden."), "", "");
+                            Globals.Journal.Insert_Journal(Convert.ToString(datarow), Convert.ToString(IndexData.Rows[datarow][1]), "", "", Convert.ToString(Globals.Fehler), "Partnerzuordnung Partner: " + IndexData.Rows[datarow][1] + " in EDOKA nicht vorhanden.", "", "");
                             return false;
                         }
 
@@ -396,7 +395,7 @@ namespace EDKB08_Single
 
             }
 
-            catch (Exception ex1)
+            catch (Exception)
             {
                 //----- Zuordnung könnte " " enthalten.
 
@@ -414,13 +413,13 @@ namespace EDKB08_Single
                         if (TmpTable.Rows.Count == 0)
                         {
                             Globals.Fehler = 3;
-                            Globals.Journal.Insert_Journal(Convert.ToString(datarow), Convert.ToString(IndexData.Rows[datarow][1]), "", "", Convert.ToString(Globals.Fehler), Convert.ToString("Partnerzuordnung Partner: " + IndexData.Rows[datarow][1] + " in EDOKA nicht vorhanden."), "", "");
+                            Globals.Journal.Insert_Journal(Convert.ToString(datarow), Convert.ToString(IndexData.Rows[datarow][1]), "", "", Convert.ToString(Globals.Fehler), "Partnerzuordnung Partner: " + IndexData.Rows[datarow][1] + " in EDOKA nicht vorhanden.", "", "");
                             return false;
                         }
 
                         return true;
                     }
-                    catch (Exception e)
+                    catch (Exception)
                     {//nichts machen
                     }
                     finally
@@ -438,8 +437,6 @@ namespace EDKB08_Single
 
                 // The VV path runs when a VV number is given, or for partner 91001634 even without
                 // one.
-                clsVV edk_VV = new clsVV();
-
                 // ---- VV-Nr bereinigen
                 string var_vv = "";
 
@@ -449,8 +446,7 @@ namespace EDKB08_Single
                 {
                     var_vv = "";
                     string[] sourcearray;
-                    string strtemp0 = Convert.ToString(IndexData.Rows[datarow][28]);
-                    sourcearray = strtemp0.Split(new char[] { ';' });
+                    sourcearray = Convert.ToString(IndexData.Rows[datarow][28]).Split(new char[] { ';' });
                     if ((sourcearray.Length == 2))
                     {
                         var_vv = sourcearray[1];
@@ -482,17 +478,17 @@ namespace EDKB08_Single
                 {
                     if (Microsoft.VisualBasic.Information.IsNumeric(var_vv))
                     {
-                        FoundKst = Get_VVPartner(var_vv);
+                        VVPartner = Get_VVPartner(var_vv);
                     }
-                    // FoundKst 0 means no VV relation was found. That is an error, except for
+                    // VVPartner 0 means no VV relation was found. That is an error, except for
                     // partner 91001634, which is accepted without a partner.
-                    if (FoundKst == 0 && Convert.ToString(IndexData.Rows[datarow][1]) != "91001634")
+                    if (VVPartner == 0 && Convert.ToString(IndexData.Rows[datarow][1]) != "91001634")
                     {
                         Globals.Fehler = 4;
-                        Globals.Journal.Insert_Journal(Convert.ToString(datarow), "", "", "", Convert.ToString(Globals.Fehler), Convert.ToString("Partnerzuordnung über VV-NR: " + IndexData.Rows[datarow][2] + " Keine VV-Beziehung in EDOKA vorhanden."), "", "");
+                        Globals.Journal.Insert_Journal(Convert.ToString(datarow), "", "", "", Convert.ToString(Globals.Fehler), "Partnerzuordnung über VV-NR: " + IndexData.Rows[datarow][2] + " Keine VV-Beziehung in EDOKA vorhanden.", "", "");
                         return false;
                     }
-                    if (FoundKst == 0 && Convert.ToString(IndexData.Rows[datarow][1]) == "91001634")
+                    if (VVPartner == 0 && Convert.ToString(IndexData.Rows[datarow][1]) == "91001634")
                     {
                         return true;
                     }
@@ -500,16 +496,12 @@ namespace EDKB08_Single
                     {
                         // The found partner is written back into column 1 so later steps of this
                         // row use it.
-                        IndexData.Rows[datarow][1] = FoundKst;
+                        IndexData.Rows[datarow][1] = VVPartner;
                         return true;
                     }
                 }
-                catch (Exception e)
+                catch (Exception)
                 {//nichts machen
-                }
-                finally
-                {
-                    edk_VV.Dispose();
                 }
             }
             //**************************************************************************************************
@@ -556,7 +548,7 @@ namespace EDKB08_Single
                     if (TmpTable.Rows.Count == 0)
                         {
                         Globals.Fehler = 5;
-                        Globals.Journal.Insert_Journal(Convert.ToString(datarow), "", "", "", Convert.ToString(Globals.Fehler), Convert.ToString("Partnerzuordung über BarcodeID: " + IndexData.Rows[datarow][3] + " Dokument in EDOKA nicht vorhanden."), "", "");
+                        Globals.Journal.Insert_Journal(Convert.ToString(datarow), "", "", "", Convert.ToString(Globals.Fehler), "Partnerzuordung über BarcodeID: " + IndexData.Rows[datarow][3] + " Dokument in EDOKA nicht vorhanden.", "", "");
                         return false;
                         }
 
@@ -579,7 +571,7 @@ namespace EDKB08_Single
                     // A document that cannot be read is error 5 too; the method then continues to
                     // the cost-centre check.
                     Globals.Fehler = 5;
-                    Globals.Journal.Insert_Journal(Convert.ToString(datarow), "", "", "", Convert.ToString(Globals.Fehler), Convert.ToString("Partnerzuordung über BarcodeID: " + IndexData.Rows[datarow][3] + " Dokument in EDOKA nicht vorhanden." + ex.Message), "", "");
+                    Globals.Journal.Insert_Journal(Convert.ToString(datarow), "", "", "", Convert.ToString(Globals.Fehler), "Partnerzuordung über BarcodeID: " + IndexData.Rows[datarow][3] + " Dokument in EDOKA nicht vorhanden." + ex.Message, "", "");
                     }
                 finally
                     {
@@ -594,7 +586,7 @@ namespace EDKB08_Single
             if (Convert.ToString(IndexData.Rows[datarow][4]) != "")
             {
                 Globals.Fehler = 6;
-                Globals.Journal.Insert_Journal(Convert.ToString(datarow), "", "", "", Convert.ToString(Globals.Fehler), Convert.ToString("Partnerzuordnung über KST ist noch nicht implementiert."), "", "");
+                Globals.Journal.Insert_Journal(Convert.ToString(datarow), "", "", "", Convert.ToString(Globals.Fehler), "Partnerzuordnung über KST ist noch nicht implementiert.", "", "");
                 return false;
             }
 
