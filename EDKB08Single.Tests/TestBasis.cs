@@ -26,13 +26,13 @@ namespace EDKB08Single.Tests
         protected TestBasis()
         {
             Directory.CreateDirectory(Arbeit);
-            Db(File.ReadAllText(Path.Combine(Wurzel, "001_EDKB08Single/src/Schema.sql")));
+            Db(File.ReadAllText(Path.Combine(Wurzel, "EDKB08_Single/Schema.sql")));
             Db(File.ReadAllText(Path.Combine(Wurzel, "example/Stammdaten.sql")));
         }
 
         private static string Ordner([CallerFilePath] string Datei = "")
         {
-            return Path.GetFullPath(Path.Combine(Path.GetDirectoryName(Datei), "..", ".."));
+            return Path.GetFullPath(Path.Combine(Path.GetDirectoryName(Datei), ".."));
         }
 
         /// <summary>
